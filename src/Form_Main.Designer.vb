@@ -325,6 +325,7 @@ Partial Class Form_Main
         '
         'Timer1
         '
+        Me.Timer1.Enabled = True
         Me.Timer1.Interval = 2000
         '
         'Form_Main

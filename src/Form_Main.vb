@@ -716,10 +716,9 @@ Public Class Form_Main
 
                     q += 1
                     s2rec += 1
-                    ' q cycles from 0 to strMarkerUBound - 1, so sample records are repeated in
-                    ' their original order. The last chunk, strMarker(strMarkerUBound), is not
-                    ' among them.
-                    If q = strMarkerUBound Then q = 0
+                    ' q cycles from 0 to strMarkerUBound, so sample records are repeated in
+                    ' their original order.
+                    If q > strMarkerUBound Then q = 0
                     ' DoEvents lets a Stop click set cancelclick while this loop runs on the UI
                     ' thread.
                     System.Windows.Forms.Application.DoEvents()
@@ -732,7 +731,7 @@ Public Class Form_Main
                         Else
                             ' Moving t to the end lets the loop run out, so the closing sections
                             ' and remainderstr are still written and the file is closed.
-                            t = Val(tbxNumberPatients.Text) + 1
+                            t = Val(tbxNumberPatients.Text) + 2
                         End If
 
                         cancelclick = False
@@ -965,7 +964,7 @@ Public Class Form_Main
                             If My.Computer.FileSystem.FileExists(strIncludeFile) = True Then
                                 tbxDisplayWindow.Text &= vbTab & vbTab & "Included file (" & (n + 1).ToString() & ") = " & schemaLocations(n) & " - Found OK *** Please verify independently ***" & vbCrLf
                             Else
-                                tbxDisplayWindow.Text &= vbTab & vbTab & "*** Unable to find Included file (" & n.ToString() & ") = " & schemaLocations(n) & " - Please double-check" & vbCrLf
+                                tbxDisplayWindow.Text &= vbTab & vbTab & "*** Unable to find Included file (" & (n + 1).ToString() & ") = " & schemaLocations(n) & " - Please double-check" & vbCrLf
                             End If
                         End If
 
