@@ -1,7 +1,9 @@
 Imports System.ComponentModel
+Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports System.Xml
+Imports Xunit
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
