@@ -54,8 +54,9 @@ Public Class Form_Main
         OpenFileDialog1.Filter = "Input Files (*.xml)|*.xml"
 
         Try
-            If tbxInputFile.Text < "" Then
+            If tbxInputFile.Text = "" Then
                 OpenFileDialog1.InitialDirectory = Application.StartupPath
+                OpenFileDialog1.FileName = ""
             Else
                 OpenFileDialog1.FileName = IO.Path.GetFileName(tbxInputFile.Text)
             End If
@@ -63,9 +64,7 @@ Public Class Form_Main
             OpenFileDialog1.InitialDirectory = Application.StartupPath
         End Try
 
-        OpenFileDialog1.ShowDialog()
-
-        tbxInputFile.Text = OpenFileDialog1.FileName
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then tbxInputFile.Text = OpenFileDialog1.FileName
 
         If IO.Path.GetExtension(tbxInputFile.Text).ToUpper = ".XML" Then
             ErrorProvider1.SetError(tbxInputFile, "")
@@ -93,8 +92,9 @@ Public Class Form_Main
         OpenFileDialog1.Filter = "Schema Files (*.xsd)|*.xsd"
 
         Try
-            If tbxSchemaFile.Text < "" Then
+            If tbxSchemaFile.Text = "" Then
                 OpenFileDialog1.InitialDirectory = Application.StartupPath
+                OpenFileDialog1.FileName = ""
             Else
                 OpenFileDialog1.FileName = IO.Path.GetFileName(tbxSchemaFile.Text)
             End If
@@ -102,9 +102,7 @@ Public Class Form_Main
             OpenFileDialog1.InitialDirectory = Application.StartupPath
         End Try
 
-        OpenFileDialog1.ShowDialog()
-
-        tbxSchemaFile.Text = OpenFileDialog1.FileName
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then tbxSchemaFile.Text = OpenFileDialog1.FileName
 
         If IO.Path.GetExtension(tbxSchemaFile.Text).ToUpper = ".XSD" Then
             ErrorProvider1.SetError(tbxSchemaFile, "")
@@ -262,7 +260,7 @@ Public Class Form_Main
         If My.Computer.FileSystem.FileExists(tbxInputFile.Text) = True Then
             tbxDisplayWindow.Text &= "Projecting file:" & vbCrLf
 
-
+            Dim OutputFile01 As StreamWriter = Nothing
             Try
                 'check the GP NACs codes and create array of valid ones
                 Dim regexGP As New Regex("^[a-zA-Z0-9]+$") 'any sequence of alphanumeric characters (will do for GPES)
@@ -519,13 +517,13 @@ Public Class Form_Main
                         End If
                     Loop
 
-                    FileD.Close()
-
                 Catch ex As Exception
                     MsgBox(ex.Message)
                     MsgBox("XML Input file is not appropriate file type or too large for memory." & vbCrLf & vbCrLf & "Please try another input file.", MsgBoxStyle.OkOnly, "Ooops...")
                     MO_Process = False
                     Exit Function
+                Finally
+                    FileD.Close()
                 End Try
 
                 'we have split the file into strings:
@@ -557,7 +555,6 @@ Public Class Form_Main
                 strIn12 = ""
                 patientcount = 0
 
-                Dim OutputFile01 As StreamWriter
                 Dim strFirst3NHSNumbers As String
                 OutputFile01 = My.Computer.FileSystem.OpenTextFileWriter(Path.Combine(tbxOutputLocation.Text, strOut), False)
 
@@ -752,6 +749,7 @@ Public Class Form_Main
                 MO_Process = True
 
             Catch ex As Exception
+                If OutputFile01 IsNot Nothing Then OutputFile01.Close()
                 tbxDisplayWindow.Text &= "Critical Fault: [" & ex.Message & "]" & vbCrLf
                 tbxDisplayWindow.Text &= "----- Processing Stopped ----- This fault must be addressed before continuing" & vbCrLf
                 MO_Process = False
@@ -931,6 +929,7 @@ Public Class Form_Main
                 Dim EsuqrReader As New XmlTextReader(tbxSchemaFile.Text)
                 EsuqrReader.XmlResolver = Nothing
                 Dim EsuqrSchema As XmlSchema = XmlSchema.Read(EsuqrReader, New System.Xml.Schema.ValidationEventHandler(AddressOf ValidationEventHandler))
+                EsuqrReader.Close()
 
                 tbxDisplayWindow.Text &= vbTab & "Schema TargetNamespace = [" & EsuqrSchema.TargetNamespace & "]" & vbCrLf
                 tbxDisplayWindow.Text &= vbTab & "Schema Source URI      = [" & Path.GetFileName(EsuqrSchema.SourceUri) & "]" & vbCrLf
@@ -947,7 +946,7 @@ Public Class Form_Main
 
                         ' The nth parsed entry is paired with the nth location from the text scan,
                         ' which assumes both list them in the same order.
-                        If n <= schemaLocationsL Then
+                        If n < schemaLocationsL Then
                             strIncludeFile = schemaLocations(n)
 
                             'for the purpose of checking file paths for files in directories, etc. I have to tidy up strIncludeFile:
@@ -961,7 +960,7 @@ Public Class Form_Main
                                 strIncludeFile = Microsoft.VisualBasic.Right(strIncludeFile, Microsoft.VisualBasic.Len(strIncludeFile) - 1)
                             End If
 
-                            If My.Computer.FileSystem.FileExists(strIncludeFile) = True Then
+                            If My.Computer.FileSystem.FileExists(Path.Combine(Path.GetDirectoryName(tbxSchemaFile.Text), strIncludeFile)) = True Then
                                 tbxDisplayWindow.Text &= vbTab & vbTab & "Included file (" & (n + 1).ToString() & ") = " & schemaLocations(n) & " - Found OK *** Please verify independently ***" & vbCrLf
                             Else
                                 tbxDisplayWindow.Text &= vbTab & vbTab & "*** Unable to find Included file (" & (n + 1).ToString() & ") = " & schemaLocations(n) & " - Please double-check" & vbCrLf
@@ -1010,12 +1009,13 @@ Public Class Form_Main
                 eventReader.XmlResolver = Nothing
                 'read the validation settings from the schema file
                 Dim eventSchema As XmlSchema = XmlSchema.Read(eventReader, New System.Xml.Schema.ValidationEventHandler(AddressOf ValidationEventHandler))
+                eventReader.Close()
 
                 Dim setting As XmlReaderSettings = New XmlReaderSettings()
 
                 'set the namespace to be the one specified in the file
-                'and keep a handle on the filename so I can process the include directive whenever the one specified is invalid.
-                setting.Schemas.Add(eventSchema.TargetNamespace, Path.GetFileName(eventSchema.SourceUri))
+                'and load it from its full location, so that it and its includes are found in any folder.
+                setting.Schemas.Add(eventSchema.TargetNamespace, eventSchema.SourceUri)
 
                 'set the validation setting to be just schema
                 setting.ValidationType = ValidationType.Schema
@@ -1024,13 +1024,14 @@ Public Class Form_Main
                 AddHandler setting.ValidationEventHandler, AddressOf ValidationEventHandler
 
                 'create the validating reader to process all validation events
-                Dim EsuqrReader As XmlReader = XmlTextReader.Create(tbxInputFile.Text, setting)
+                Using EsuqrReader As XmlReader = XmlTextReader.Create(tbxInputFile.Text, setting)
 
-                'simulate processing the document
-                EsuqrReader.MoveToContent()
-                ' Validation happens as the reader advances, so the whole document must be read.
-                While EsuqrReader.Read
-                End While
+                    'simulate processing the document
+                    EsuqrReader.MoveToContent()
+                    ' Validation happens as the reader advances, so the whole document must be read.
+                    While EsuqrReader.Read
+                    End While
+                End Using
 
 
                 MO_ValidateSchema = True

@@ -13,11 +13,12 @@ Imports Xunit
 ''' </summary>
 Public Class FormMainTests
     Private ReadOnly OutFolder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Private Shared ReadOnly DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
 
     Public Sub New()
         Directory.CreateDirectory(OutFolder)
-        ' The schema is loaded by its file name from the current folder.
-        Environment.CurrentDirectory = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
+        ' The data files are named relative to the current folder.
+        Environment.CurrentDirectory = DataFolder
     End Sub
 
     Private Shared Sub Raise(form As Form_Main, handler As String, Optional e As EventArgs = Nothing)
@@ -32,8 +33,8 @@ Public Class FormMainTests
         Return form
     End Function
 
-    Private Function Project(input As String, patients As String, gps As String, Optional xmlType As String = "FF") As Form_Main
-        Dim form = Loaded()
+    Private Function Project(input As String, patients As String, gps As String, Optional xmlType As String = "FF", Optional form As Form_Main = Nothing) As Form_Main
+        form = If(form, Loaded())
         form.pubstrXMLtype = xmlType
         form.tbxInputFile.Text = input
         form.tbxNumberPatients.Text = patients
@@ -43,6 +44,26 @@ Public Class FormMainTests
         Raise(form, "btnGo_Click")
         Return form
     End Function
+
+    ''' <summary>
+    ''' Answers the next modal window, a file dialog or a message box, with the result. Until it
+    ''' opens, each tick runs beforeAsked once.
+    ''' </summary>
+    Private Shared Sub Answer(result As DialogResult, Optional beforeAsked As Action = Nothing)
+        Dim timer As New Timer() With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(open) open.Modal)
+                If dialog IsNot Nothing Then
+                    timer.Stop()
+                    dialog.DialogResult = result
+                ElseIf beforeAsked IsNot Nothing Then
+                    beforeAsked()
+                    beforeAsked = Nothing
+                End If
+            End Sub
+        timer.Start()
+    End Sub
 
     Private Function Projected() As String()
         Return Directory.GetFiles(OutFolder, "* - projected to *")
@@ -83,12 +104,22 @@ Public Class FormMainTests
         Assert.Contains("Included file (1) = ./types.xsd - Found OK", log)
         Assert.Contains("*** Unable to find Included file (2) = absent.xsd", log)
         Assert.Contains("----- end of schema file (.xsd) validation processing -----", log)
+
+        ' From another folder, an include is looked for beside the schema.
+        Environment.CurrentDirectory = OutFolder
+        form.tbxSchemaFile.Text = Path.Combine(DataFolder, "GPES-E-Q-QR.xsd")
+        form.tbxDisplayWindow.Text = ""
+        Raise(form, "btnGo_Click")
+        Assert.Contains("Included file (1) = ./types.xsd - Found OK", form.tbxDisplayWindow.Text)
     End Sub
 
     <Fact>
     Public Sub ValidateInputFile_LogsErrorsAndFaults()
         Dim logs As New List(Of String)
-        For Each files In {({"GPES-E-Q-QR.xsd", "freeform.xml"}), ({"GPES-E-Q-QR.xsd", "invalid.xml"}), ({"absent.xsd", "freeform.xml"})}
+        Dim elsewhere = {Path.Combine(DataFolder, "GPES-E-Q-QR.xsd"), Path.Combine(DataFolder, "invalid.xml")}
+        For Each files In {({"GPES-E-Q-QR.xsd", "freeform.xml"}), ({"GPES-E-Q-QR.xsd", "invalid.xml"}), ({"absent.xsd", "freeform.xml"}), elsewhere}
+            ' The last pair is given by full paths from another folder.
+            If files Is elsewhere Then Environment.CurrentDirectory = OutFolder
             Dim form = Loaded()
             form.tbxSchemaFile.Text = files(0)
             form.tbxInputFile.Text = files(1)
@@ -101,6 +132,7 @@ Public Class FormMainTests
         Assert.Matches("ERROR: .*PatientTable.NHS-Number", logs(1))
         Assert.Contains("Critical Fault: [", logs(2))
         Assert.DoesNotContain("----- end of input file", logs(2))
+        Assert.Matches("ERROR: .*PatientTable.NHS-Number", logs(3))
     End Sub
 
     <Fact>
@@ -176,6 +208,41 @@ Public Class FormMainTests
         Raise(form, "btnStop_Click")
         Assert.Equal("Stop", form.btnStop.Text)
         Assert.Equal("", form.tbxDisplayWindow.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Pickers_FilterTheirFiles_FlagAWrongType_EndAFolderWithABackslash()
+        Dim form = Loaded()
+        form.tbxSchemaFile.Text = "freeform.xml"
+        Answer(DialogResult.OK)
+        Raise(form, "tbxSchemaFile_DoubleClick")
+        Assert.Equal("Schema Files (*.xsd)|*.xsd", form.OpenFileDialog1.Filter)
+        Assert.Equal("Please select a valid .XSD schema file", form.ErrorProvider1.GetError(form.tbxSchemaFile))
+
+        form.tbxInputFile.Text = "freeform.xml"
+        Answer(DialogResult.OK)
+        Raise(form, "tbxInputFile_DoubleClick")
+        Assert.Equal("Input Files (*.xml)|*.xml", form.OpenFileDialog1.Filter)
+        Assert.Equal("freeform.xml", form.tbxInputFile.Text)
+        Assert.Equal("", form.ErrorProvider1.GetError(form.tbxInputFile))
+
+        form.tbxOutputLocation.Text = OutFolder
+        Answer(DialogResult.OK)
+        Raise(form, "tbxOutputLocation_DoubleClick")
+        Assert.Equal(OutFolder & "\", form.tbxOutputLocation.Text)
+        Assert.Equal("", form.ErrorProvider1.GetError(form.tbxOutputLocation))
+    End Sub
+
+    <Fact>
+    Public Sub StopAnsweredNo_EndsTheRunEarlyWithTheFileWhole()
+        Dim form = Loaded()
+        Answer(DialogResult.No, Sub() Raise(form, "btnStop_Click"))
+        Project("freeform.xml", "200000", "A1", form:=form)
+        Assert.Contains("----- end of input file projected to output file processing -----", form.tbxDisplayWindow.Text)
+        Dim doc As New XmlDocument()
+        doc.Load(Assert.Single(Projected()))
+        Dim records = doc.GetElementsByTagName("freeform-record")
+        Assert.InRange(records.Count, 1, 199999)
     End Sub
 
     <Fact>
