@@ -926,23 +926,23 @@ Public Class Form_Main
                 'next part runs through all include files and checks that they can be found
 
                 Dim strIncludeFile As String = ""
-                Dim EsuqrReader As New XmlTextReader(tbxSchemaFile.Text)
-                EsuqrReader.XmlResolver = Nothing
-                Dim EsuqrSchema As XmlSchema = XmlSchema.Read(EsuqrReader, New System.Xml.Schema.ValidationEventHandler(AddressOf ValidationEventHandler))
-                EsuqrReader.Close()
+                Dim schemaReader As New XmlTextReader(tbxSchemaFile.Text)
+                schemaReader.XmlResolver = Nothing
+                Dim parsedSchema As XmlSchema = XmlSchema.Read(schemaReader, New System.Xml.Schema.ValidationEventHandler(AddressOf ValidationEventHandler))
+                schemaReader.Close()
 
-                tbxDisplayWindow.Text &= vbTab & "Schema TargetNamespace = [" & EsuqrSchema.TargetNamespace & "]" & vbCrLf
-                tbxDisplayWindow.Text &= vbTab & "Schema Source URI      = [" & Path.GetFileName(EsuqrSchema.SourceUri) & "]" & vbCrLf
-                tbxDisplayWindow.Text &= vbTab & vbTab & "No. of included files = [" & EsuqrSchema.Includes.Count.ToString & "]" & vbCrLf
+                tbxDisplayWindow.Text &= vbTab & "Schema TargetNamespace = [" & parsedSchema.TargetNamespace & "]" & vbCrLf
+                tbxDisplayWindow.Text &= vbTab & "Schema Source URI      = [" & Path.GetFileName(parsedSchema.SourceUri) & "]" & vbCrLf
+                tbxDisplayWindow.Text &= vbTab & vbTab & "No. of included files = [" & parsedSchema.Includes.Count.ToString & "]" & vbCrLf
 
                 ' Includes holds include, import and redefine entries alike. A count that differs
                 ' from the text scan is only reported.
-                If EsuqrSchema.Includes.Count <> schemaLocationsL Then
+                If parsedSchema.Includes.Count <> schemaLocationsL Then
                     tbxDisplayWindow.Text &= vbTab & vbTab & "*** Double-check no. of include, import and redefine files as text-based check suggests there are [" & schemaLocationsL.ToString & "]" & vbCrLf
                 End If
 
-                If EsuqrSchema.Includes.Count > 0 Then
-                    For n As Integer = 0 To EsuqrSchema.Includes.Count - 1
+                If parsedSchema.Includes.Count > 0 Then
+                    For n As Integer = 0 To parsedSchema.Includes.Count - 1
 
                         ' The nth parsed entry is paired with the nth location from the text scan,
                         ' which assumes both list them in the same order.
@@ -1024,12 +1024,12 @@ Public Class Form_Main
                 AddHandler setting.ValidationEventHandler, AddressOf ValidationEventHandler
 
                 'create the validating reader to process all validation events
-                Using EsuqrReader As XmlReader = XmlTextReader.Create(tbxInputFile.Text, setting)
+                Using inputReader As XmlReader = XmlTextReader.Create(tbxInputFile.Text, setting)
 
                     'simulate processing the document
-                    EsuqrReader.MoveToContent()
+                    inputReader.MoveToContent()
                     ' Validation happens as the reader advances, so the whole document must be read.
-                    While EsuqrReader.Read
+                    While inputReader.Read
                     End While
                 End Using
 
