@@ -537,7 +537,7 @@ Public Class Form_Main
                 Dim strMarkerUBound As Integer = q
                 q = 0
                 u = 0 'this is the counter for the number of GPs (practices) listed
-                Dim blnStartOverride2 As Boolean = False 'this Boolean is True while a <query-results> block is open in the output
+                Dim blnBlockOpen As Boolean = False 'this Boolean is True while a <query-results> block is open in the output
                 w = 1
                 Dim blnStarted As Boolean = False 'this Boolean is True once the header for the current practice has been written
                 Dim o2rec, p2rec, q2rec, r2rec, s2rec, t2rec, u2rec, v2rec, w2rec, x2rec, y2rec, z2rec, patientcount As Integer
@@ -559,7 +559,7 @@ Public Class Form_Main
                 OutputFile01 = My.Computer.FileSystem.OpenTextFileWriter(Path.Combine(tbxOutputLocation.Text, strOut), False)
 
                 OutputFile01.Write(str1)
-                blnStartOverride2 = False
+                blnBlockOpen = False
                 ' Worked split for 500 patients over 3 practices: the boundaries are 500/3 rounded
                 ' = 167 and 1000/3 rounded = 333. The switch happens before the boundary patient
                 ' is written, so the practices get patients 1-166, 167-332 and 333-500 (166, 166
@@ -602,12 +602,12 @@ Public Class Form_Main
                     ' a fresh str1H and str2 carrying the new practice code and issue time.
                     If blnStarted = False Then
 
-                        If blnStartOverride2 = True Then
+                        If blnBlockOpen = True Then
                             OutputFile01.Write(str3)
-                            blnStartOverride2 = False
+                            blnBlockOpen = False
                         End If
 
-                        If blnStartOverride2 = False Then
+                        If blnBlockOpen = False Then
                             ' s2rec restarts at 3 for every block. It becomes the record's rid and
                             ' the reference suffix, and climbs by one per record.
                             s2rec = 3
@@ -630,7 +630,7 @@ Public Class Form_Main
                             s2rec = 3
                             OutputFile01.Write(str1H)
                             OutputFile01.Write(str2)
-                            blnStartOverride2 = True
+                            blnBlockOpen = True
                             blnStarted = True
                         End If
                     End If
@@ -739,9 +739,9 @@ Public Class Form_Main
 
                 ' The last practice's block is still open here and must be closed before the
                 ' trailing text.
-                If blnStartOverride2 = True Then
+                If blnBlockOpen = True Then
                     OutputFile01.Write(str3)
-                    blnStartOverride2 = False
+                    blnBlockOpen = False
                 End If
                 OutputFile01.Write(remainderstr)
                 OutputFile01.Close()
