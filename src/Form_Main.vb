@@ -294,7 +294,6 @@ Public Class Form_Main
 
                 Dim strOut, strIn2, strIn3, strRemainder2 As String
                 Dim FileD As System.IO.StreamReader
-                Dim lngLen As Integer
 
                 ' The output name carries the input name, patient count, practice count and
                 ' today's date, so runs on another day do not replace each other.
@@ -303,7 +302,6 @@ Public Class Form_Main
                 FileD = New System.IO.StreamReader(tbxInputFile.Text)
 
                 Try
-                    lngLen = FileLen(tbxInputFile.Text)
                     strRemainder2 = FileD.ReadToEnd
                     ' The lower-case copy is used only for searching, so tag names match in any
                     ' case while the output keeps the original case.
@@ -435,7 +433,6 @@ Public Class Form_Main
                         ' block both are the same.
                         Do While bln1 = False Or l2 < 1
                             If Mid$(strIn2, l2, 16) = "</query-results>" Then
-                                l2 = l2 + 0
                                 bln1 = True
                             Else
                                 l2 = l2 - 1
@@ -491,7 +488,6 @@ Public Class Form_Main
                                 Dim n4 As Integer = Len(strMarker(q))
                                 Do While blnfinished3 = False Or n4 < 1
                                     If Mid$(strMarker(q), n4, 1) = ">" Then
-                                        n4 = n4 + 0
                                         blnfinished3 = True
                                     Else
                                         n4 = n4 - 1
@@ -627,7 +623,6 @@ Public Class Form_Main
                             u2rec = strIn11.IndexOf(strIn3, 0) + 17
                             v2rec = strIn11.IndexOf(ChrW(34), u2rec + 1)
                             str2 = Microsoft.VisualBasic.Left(str2, u2rec) & String.Format("{0:yyyy-MM-ddTHH:mm:ss}", DateTime.Now) & Microsoft.VisualBasic.Right(str2, Len(str2) - v2rec)
-                            s2rec = 3
                             OutputFile01.Write(str1H)
                             OutputFile01.Write(str2)
                             blnBlockOpen = True
@@ -909,10 +904,7 @@ Public Class Form_Main
                     ' With no resolver, external resources referenced by the file are not fetched
                     ' while reading.
                     readerSchema.XmlResolver = Nothing
-                    Dim schemaX As XmlSchema = XmlSchema.Read(readerSchema, New System.Xml.Schema.ValidationEventHandler(AddressOf ValidationEventHandler))
-
-                    Dim schemaL1 As XmlSchemaInclude = New XmlSchemaInclude()
-                    schemaL1.Schema = schemaX
+                    XmlSchema.Read(readerSchema, New System.Xml.Schema.ValidationEventHandler(AddressOf ValidationEventHandler))
 
                     readerSchema.WhitespaceHandling = System.Xml.WhitespaceHandling.None
                     readerSchema.Read()
