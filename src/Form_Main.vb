@@ -1049,7 +1049,7 @@ Public Class Form_Main
     End Sub
 
     Private Sub tbxNumberPatients_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbxNumberPatients.TextChanged
-        Dim strError As String = tbxFirst3NHSNumber.Text 'keeps an existing value if Try fails below)
+        Dim strError As String = tbxNumberPatients.Text 'keeps an existing value if Try fails below)
         Try
             strError = Val(tbxNumberPatients.Text).ToString()
 
